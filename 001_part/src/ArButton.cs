@@ -41,6 +41,24 @@ public partial class ArButton : Button
         }
     }
 
+    /// <summary>
+    /// The button's own colour, kept while HoverColor is shown.
+    /// </summary>
+    private Color mBackColor;
+
+    protected override void OnMouseEnter(System.EventArgs e)
+    {
+        base.OnMouseEnter(e);
+        mBackColor = this.BackColor;
+        this.BackColor = mColor;
+    }
+
+    protected override void OnMouseLeave(System.EventArgs e)
+    {
+        base.OnMouseLeave(e);
+        this.BackColor = mBackColor;
+    }
+
     protected override void OnMouseDown(MouseEventArgs mevent)
     {
         base.OnMouseDown(mevent);

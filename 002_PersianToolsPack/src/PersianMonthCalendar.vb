@@ -315,6 +315,7 @@ Imports System.Resources
             End If
             s = PersianYear & "/" & PersianMonth & "/" & l.Text
         End If
+        tl.SetToolTip(l, s)
     End Sub
     Private Sub MyEventHandler_mouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try

@@ -250,7 +250,15 @@ namespace GaltaRen
 
 
 
-                    serialPort1.ReceivedBytesThreshold = 1;
+                    // Mono has no setter for ReceivedBytesThreshold and throws
+                    // NotImplementedException; 1 is its default there anyway.
+                    try
+                    	{
+                            serialPort1.ReceivedBytesThreshold = 1;
+                    	}
+                    catch (NotImplementedException)
+                    	{
+                    	}
                     // Only the baud rate is set here; SearchModem chooses the port name.
                     serialPort1.BaudRate = 38400;
             	}
@@ -783,6 +791,19 @@ namespace GaltaRen
 
             public void PlaySound(string VoiceNumber, string ChannelNumber)
             	{
+                    if (serialPort1.IsOpen != true)
+                    	{
+                            return;
+                    	}
+
+
+                    // Sends 90 plus the voice number, then 70 plus the channel as the line's
+                    // off-hook code.
+                    buf[0] = Convert.ToByte(voice_package_code + Convert.ToByte(VoiceNumber));
+                    serialPort1.Write(buf, 0, 1);
+
+                    buf[0] = Convert.ToByte(Line_off_hook + Convert.ToByte(ChannelNumber));
+                    serialPort1.Write(buf, 0, 1);
             	}
 
             public void StopSound(string VoiceNumber, string ChannelNumber)
