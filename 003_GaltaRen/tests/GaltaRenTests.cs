@@ -53,7 +53,7 @@ public class GaltaRenTests : IDisposable
         standIn = Process.Start(start);
         standIn.OutputDataReceived += (s, e) => { if (e.Data != null) received.Add(e.Data); };
         standIn.BeginOutputReadLine();
-        while (!File.Exists("com1"))
+        while (!File.Exists("com1") && !standIn.HasExited)
             Thread.Sleep(10);
     }
 
