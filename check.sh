@@ -8,7 +8,7 @@ if [ -z "${DISPLAY:-}" ]; then
 fi
 # No build servers are left running after the script ends.
 export MSBUILDDISABLENODEREUSE=1 DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1
-build="-nodeReuse:false -p:UseSharedCompilation=false"
+build="-p:UseSharedCompilation=false"
 
 stubs=003_GaltaRen/stubs
 gcc -o $stubs/modem $stubs/modem.c

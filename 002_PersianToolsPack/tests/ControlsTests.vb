@@ -150,6 +150,7 @@ Public Class DialogTests
         AddHandler picker.DateSelected, Sub(pdt As PersianDate.PersianDateType) raised.Add(pdt.shortDate)
         host.Controls.Add(picker)
         host.Show()
+        Dim today As PersianDate.PersianDateType = PersianDate.ToShamsi(Now)
         Dim popUp As Form = Nothing
         ' While the pop-up is shown modally, a timer presses day 10 of its calendar.
         Dim chooser As New Timer With {.Interval = 100}
@@ -159,13 +160,12 @@ Public Class DialogTests
                                      Next
                                      If popUp Is Nothing Then Return
                                      chooser.Stop()
-                                     Dim day As Label = PersianMonthCalendarTests.DayCell(popUp, PersianDate.ToShamsi(Now).month, "10")
+                                     Dim day As Label = PersianMonthCalendarTests.DayCell(popUp, today.month, "10")
                                      PersianMonthCalendarTests.Mouse(day, "OnMouseDown")
                                  End Sub
         chooser.Start()
         CType(picker.Controls.Find("btnDropDown", True)(0), Button).PerformClick()
 
-        Dim today As PersianDate.PersianDateType = PersianDate.ToShamsi(Now)
         Dim chosen As PersianDate.PersianDateType = PersianDate.ToShamsi(PersianDate.ToMiladi(today.Year, today.month, 10))
         Assert.False(popUp.Visible)
         Assert.Equal(New String() {chosen.shortDate}, raised)
