@@ -251,14 +251,14 @@ Public Class PersianDate
     End Function
 
     ''' <summary>
-    ''' The parts here are Western and are joined month first. Turning the string into a Date
-    ''' follows the current culture's date parsing.
+    ''' The parts here are Western and are joined month first. The string is read as a Date
+    ''' month first in every culture.
     ''' </summary>
     Public Shared Function ToShamsi(ByVal iyear As Short, ByVal iMonth As Byte, ByVal iDay As Byte) As PersianDateType
         Dim tmp As New PersianDateType
         Dim date1 As Date
         Try
-            date1 = iMonth & "/" & iDay & "/" & iyear
+            date1 = Date.Parse(iMonth & "/" & iDay & "/" & iyear, Globalization.CultureInfo.InvariantCulture)
         Catch ex As Exception
             ' Error 13 is raised when the joined string is not a valid Date.
             Err.Raise(13, "PersianToolsPack ", iMonth & "/" & iDay & "/" & iyear & "(MM/dd/yyyy) is not valid Date.")

@@ -8,6 +8,8 @@ Partial Class PersianDatePicker
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        ' The calendar window is only hidden when it closes, so it is released with the picker.
+        If disposing Then frmMonth.Dispose()
         MyBase.Dispose(disposing)
     End Sub
     Friend WithEvents btnDropDown As System.Windows.Forms.Button

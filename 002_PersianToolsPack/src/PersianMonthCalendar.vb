@@ -30,7 +30,9 @@ Imports System.Resources
             If l Is Nothing Then l = New Label
             ' Every day cell and header takes this size, measured from one day name in the current
             ' font.
-            _Size = l.CreateGraphics.MeasureString(Persian_DayName(4), _font)
+            Using g As Graphics = l.CreateGraphics
+                _Size = g.MeasureString(Persian_DayName(4), _font)
+            End Using
             ' iPersianMonth is 0 until Load, so a font set before that only re-measures the cell
             ' size.
             If iPersianMonth <> 0 Then initCalendar(iPersianYear, iPersianMonth)
@@ -45,7 +47,9 @@ Imports System.Resources
 
         'Add any initialization after the InitializeComponent() call
         l = New Label
-        _Size = l.CreateGraphics.MeasureString(Persian_DayName(4), _font)
+        Using g As Graphics = l.CreateGraphics
+            _Size = g.MeasureString(Persian_DayName(4), _font)
+        End Using
         ' The Font setter creates a new label when l is Nothing.
         l = Nothing
 
@@ -54,7 +58,9 @@ Imports System.Resources
         ' cell gives 1 + 7 * 41 = 288. The height counts the header row and 6 week rows.
         Me.Width = 1 + 7 * (_Size.Width + 1)
         Me.Height = 1 + 7 * (_Size.Height + 2) + Me.pnlTitle.Height + Me.pnlStatus.Height
-        Me.pnlStatus.Width = Me.pnl.Width = Me.pnlTitle.Width = Me.Width
+        Me.pnlStatus.Width = Me.Width
+        Me.pnl.Width = Me.Width
+        Me.pnlTitle.Width = Me.Width
     End Sub
 
     Private Sub PersianMonthCalendar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -189,9 +195,14 @@ Imports System.Resources
 
     Private Sub initCalendar(ByVal iYear As Integer, ByVal iMonth As Integer)
         Dim bDayName(5, 6, 2) As Byte
-        ' Old day labels are removed before the grid is rebuilt. Every rebuild creates new labels
-        ' and attaches handlers to them.
+        ' Old day labels are removed and released before the grid is rebuilt. Every rebuild creates
+        ' new labels and attaches handlers to them.
+        Dim oldLabels(pnl.Controls.Count - 1) As Control
+        pnl.Controls.CopyTo(oldLabels, 0)
         pnl.Controls.Clear()
+        For Each old As Control In oldLabels
+            old.Dispose()
+        Next
         bDayName = MonthGrid(iYear, iMonth)
         lblYearMonth.Text = iPersianYear & "/" & iPersianMonth
         Try
@@ -332,7 +343,10 @@ Imports System.Resources
 
     Private Sub MyEventHandler_mouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim l As Label = CType(sender, Label)
+        ' The hover font that MyEventHandler_mouseEnter made is released here.
+        Dim f As Font = l.Font
         l.Font = _font
+        If f IsNot _font Then f.Dispose()
         ' This restores the colour initCalendar gave: black for days of the shown month, violet
         ' for neighbouring months.
         If Val(l.Tag) = iPersianMonth Then
@@ -409,11 +423,15 @@ Imports System.Resources
 
         Me.Width = 1 + 7 * (_Size.Width + 1)
         Me.Height = 1 + 7 * (_Size.Height + 2) + Me.pnlTitle.Height + Me.pnlStatus.Height
-        Me.pnlStatus.Width = Me.pnl.Width = Me.pnlTitle.Width = Me.Width
+        ' pnlTitle keeps its docked width: setting it here would resize this label again.
+        Me.pnlStatus.Width = Me.Width
+        Me.pnl.Width = Me.Width
     End Sub
 
     Private Function SetSize(ByVal f As Font) As Size
         l = New Label
-        _Size = l.CreateGraphics.MeasureString(Persian_DayName(4), _font)
+        Using g As Graphics = l.CreateGraphics
+            _Size = g.MeasureString(Persian_DayName(4), _font)
+        End Using
     End Function
 End Class

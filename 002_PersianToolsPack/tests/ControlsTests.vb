@@ -66,8 +66,11 @@ Public Class PersianMonthCalendarTests
     <Fact>
     Public Sub TitleFollowsLoadTheMonthMenuAndNextAndPreviousAcrossYearEnds()
         Assert.Equal(today.Year & "/" & today.month, Title)
+        Dim oldDay As Label = Cell(today.month, "1")
         CType(Component("MenuItem12"), MenuItem).PerformClick()
         Assert.Equal(today.Year & "/12", Title)
+        ' The rebuilt grid releases the labels it replaced.
+        Assert.True(oldDay.IsDisposed)
         CType(Find("btnNext"), Button).PerformClick()
         Assert.Equal(today.Year + 1 & "/1", Title)
         CType(Find("btnPrev"), Button).PerformClick()

@@ -22,6 +22,14 @@ Public Class PersianDateTests
         Assert.Equal("سه‌شنبه ، بيست و چهار آذر ، يك هزار و چهارصد و پنج", pdt.ToString())
         Assert.Equal(pdt.ToString(), pdt.to_String())
         Assert.Equal("1405/09/24", PersianDate.ToShamsi(2026, 12, 15).shortDate)
+        ' The parts are read month first under a culture that writes the day first, too.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Assert.Equal("1405/09/10", PersianDate.ToShamsi(2026, 12, 1).shortDate)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>

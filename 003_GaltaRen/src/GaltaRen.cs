@@ -138,8 +138,7 @@ namespace GaltaRen
                 #region  Events
 
             /// <summary>
-            /// Every event below is raised from timer1's Tick on the UI thread, and may be raised
-            /// while that tick is still pumping messages with DoEvents.
+            /// Every event below is raised from timer1's Tick on the UI thread.
             /// </summary>
             public delegate void PhoneNumberEvent(PhoneNumberEventArgs e);
             public event PhoneNumberEvent Number;
@@ -224,10 +223,12 @@ namespace GaltaRen
             private void InitializeComponent()
             	{
                     components = new System.ComponentModel.Container();
-                    this.timer1 = new System.Windows.Forms.Timer();
+                    this.timer1 = new System.Windows.Forms.Timer(components);
                     this.timer1.Tick += new System.EventHandler(this.timer1_Tick);
-                    this.timer2 = new System.Windows.Forms.Timer();
+                    this.timer2 = new System.Windows.Forms.Timer(components);
                     this.timer2.Tick += new System.EventHandler(this.timer2_Tick);
+                    // Disposing the component disposes the timers and the port, which closes it.
+                    components.Add(serialPort1);
             	}
 
             public GaltaRen(System.ComponentModel.IContainer container)
@@ -520,7 +521,9 @@ namespace GaltaRen
                     channel_number = val_tmp - start_package_code ;
 
                     // Reads until the end code 150. The wait loops have no time limit, so the tick
-                    // returns only once a package ends.
+                    // returns only once a package ends. timer1 is off meanwhile so its own Tick
+                    // cannot run again inside DoEvents and take package bytes as new codes.
+                    timer1.Enabled = false;
                     while(true)
                     		{
                     while(serialPort1.BytesToRead == 0)
@@ -594,6 +597,8 @@ namespace GaltaRen
                                     num = num + Convert.ToString(val_tmp);
                             	}
                     		}
+                    // Polling goes on unless an event handler's search closed the port.
+                    timer1.Enabled = serialPort1.IsOpen;
             	}
 
             /// <summary>

@@ -163,6 +163,15 @@ public class GaltaRenTests : IDisposable
     }
 
     [Fact]
+    public void DisposingTheComponentClosesThePortAndStopsThePolling()
+    {
+        Connect();
+        modem.Dispose();
+        Send("222", 1);
+        Assert.Empty(events);
+    }
+
+    [Fact]
     public void CommandsSendTheirBytesOnlyOnAnOpenPort()
     {
         StartStandIn(3);
