@@ -21,11 +21,11 @@ namespace GaltaRen
                     public string phoneNumber;
                     public string channelNumber;
 
-                    public PhoneNumberEventArgs(string my_var1, string my_var2)
+                    public PhoneNumberEventArgs(string phoneNumber, string channelNumber)
                     	{
-                                            phoneNumber = my_var1;
+                                            this.phoneNumber = phoneNumber;
                              
-                                            channelNumber = my_var2;
+                                            this.channelNumber = channelNumber;
                               
                     	}
             	}
@@ -38,15 +38,15 @@ namespace GaltaRen
                     public string  Hour;
                     public string Minute;
 
-                    public DateTimeEventArgs(string my_var1, string my_var2, string my_var3, string my_var4)
+                    public DateTimeEventArgs(string month, string date, string hour, string minute)
                     	{
-                                            Month = my_var1;
+                                            Month = month;
                               
-                                            Date = my_var2;
+                                            Date = date;
                               
-                                            Hour = my_var3;
+                                            Hour = hour;
                              
-                                            Minute = my_var4;
+                                            Minute = minute;
                     	}
                 	}
 
@@ -55,9 +55,9 @@ namespace GaltaRen
 
                     public string Channel;
 
-                    public Hook_OnEventArgs(string my_var1)
+                    public Hook_OnEventArgs(string channel)
                     	{
-                                            Channel = my_var1;
+                                            Channel = channel;
                     	}
                 	}
 
@@ -66,9 +66,9 @@ namespace GaltaRen
 
                     public string Channel;
 
-                    public Hook_OffEventArgs(string my_var1)
+                    public Hook_OffEventArgs(string channel)
                     	{
-                                            Channel = my_var1;
+                                            Channel = channel;
                     	}
                 	}
 
@@ -77,9 +77,9 @@ namespace GaltaRen
 
                     public string Channel;
 
-                    public RingEventArgs(string my_var1)
+                    public RingEventArgs(string channel)
                     	{
-                                            Channel = my_var1;
+                                            Channel = channel;
                     	}
                 	}
 
@@ -89,11 +89,11 @@ namespace GaltaRen
                     public string VoiceNumber;
                     public string Value;
 
-                    public ToneEventArgs(string my_var1, string my_var2)
+                    public ToneEventArgs(string voiceNumber, string value)
                     	{
-                                            VoiceNumber = my_var1;
+                                            VoiceNumber = voiceNumber;
                               
-                                            Value = my_var2;
+                                            Value = value;
                     	}
                 	}
 
@@ -102,9 +102,9 @@ namespace GaltaRen
 
                     public string Password;
 
-                    public DriverGetInEventArgs(string my_var1)
+                    public DriverGetInEventArgs(string password)
                     	{
-                                            Password = my_var1;
+                                            Password = password;
                     	}
                 	}
 
@@ -113,9 +113,9 @@ namespace GaltaRen
 
                     public string Password;
 
-                    public DriverGetOutEventArgs(string my_var1)
+                    public DriverGetOutEventArgs(string password)
                     	{
-                                            Password = my_var1;
+                                            Password = password;
                     	}
                 	}
 
@@ -125,11 +125,11 @@ namespace GaltaRen
                     public string Password;
                     public string Price;
 
-                    public DriverPriceEventArgs(string my_var1, string my_var2)
+                    public DriverPriceEventArgs(string password, string price)
                     	{
-                                            Password = my_var1;
+                                            Password = password;
                               
-                                            Price = my_var2;
+                                            Price = price;
                     	}
                 	}
 
