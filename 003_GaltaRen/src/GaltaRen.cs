@@ -269,7 +269,7 @@ namespace GaltaRen
             	{
 
                     int val_tmp = 0;
-                    int val_tmp2 = 0;
+                    int low_byte = 0;
                     string num = null;
                     string month, date, hour, minute;
 
@@ -345,7 +345,7 @@ namespace GaltaRen
 
                             // ReadByte waits without a limit, because no ReadTimeout is set on the
                             // port.
-                            val_tmp2 = serialPort1.ReadByte();
+                            low_byte = serialPort1.ReadByte();
 
                             timer2.Enabled = false;
                             timer2.Interval = 5;
@@ -359,7 +359,7 @@ namespace GaltaRen
 
                             // The payload is the low byte, then the high byte. Low 16 and high 2
                             // give 2 * 256 + 16 = 528.
-                            val_tmp = Convert.ToInt32(256 * (serialPort1.ReadByte())) + val_tmp2;
+                            val_tmp = 256 * serialPort1.ReadByte() + low_byte;
 
                             //Driver Price
                             if (DriverPrice != null)
@@ -385,7 +385,7 @@ namespace GaltaRen
                             	}
                             timer1.Enabled = true;
 
-                            val_tmp2 = serialPort1.ReadByte();
+                            low_byte = serialPort1.ReadByte();
 
                             timer2.Enabled = false;
                             timer2.Interval = 5;
@@ -397,7 +397,7 @@ namespace GaltaRen
                             	}
                             timer1.Enabled = true;
 
-                            val_tmp = Convert.ToInt32(256 * (serialPort1.ReadByte())) + val_tmp2;
+                            val_tmp = 256 * serialPort1.ReadByte() + low_byte;
 
                             // Kept so later DPrice messages carry this password.
                             // DriverStatus(false) resets it to 0.
@@ -429,7 +429,7 @@ namespace GaltaRen
                             	}
                             timer1.Enabled = true;
 
-                            val_tmp2 = serialPort1.ReadByte();
+                            low_byte = serialPort1.ReadByte();
 
                             timer2.Enabled = false;
                             timer2.Interval = 5;
@@ -441,7 +441,7 @@ namespace GaltaRen
                             	}
                             timer1.Enabled = true;
 
-                            val_tmp = Convert.ToInt32(256 * (serialPort1.ReadByte())) + val_tmp2;
+                            val_tmp = 256 * serialPort1.ReadByte() + low_byte;
 
 
                             if (DriverGetIn != null)
@@ -466,7 +466,7 @@ namespace GaltaRen
                             	}
                             timer1.Enabled = true;
 
-                            val_tmp2 = serialPort1.ReadByte();
+                            low_byte = serialPort1.ReadByte();
 
                             timer2.Enabled = false;
                             timer2.Interval = 5;
@@ -478,7 +478,7 @@ namespace GaltaRen
                             	}
                             timer1.Enabled = true;
 
-                            val_tmp = Convert.ToInt32(256 * (serialPort1.ReadByte())) + val_tmp2;
+                            val_tmp = 256 * serialPort1.ReadByte() + low_byte;
 
 
                             if (DriverGetOut != null)
@@ -764,7 +764,7 @@ namespace GaltaRen
 
                             if (sabapensnum == "p" | sabapensnum == "P")
                             	{
-                                            buf[0] = Convert.ToByte(10);
+                                            buf[0] = 10;
                                             serialPort1.Write(buf, 0, 1);
                             	}
                             else
