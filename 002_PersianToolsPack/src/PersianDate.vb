@@ -118,13 +118,12 @@ Public Class PersianDate
 
         Friend Sub setDate(ByVal indate As Date)
             Try
-                Dim tmpNumberToString As New NumberToString
                 ' Only the date part of indate counts.
                 Dim lngDaysSinceZero As Double = Int(indate.ToOADate)
                 ' An OLE Automation date counts days from 30 Dec 1899, which is Julian Day Number
                 ' 2415019, so adding the offset gives the JDN. For example, 1 Jan 1900 has OADate
                 ' 2, which gives JDN 2415021. Int drops the time of day.
-                Dim Miladi_jdn As Int32 = CInt(lngDaysSinceZero) + 2415019
+                Dim Miladi_jdn As Int32 = CInt(lngDaysSinceZero) + M_Persian.JDNno
                 Dim iMonth As Integer
                 Dim iYear As Integer
                 Dim iDay As Integer
@@ -152,9 +151,9 @@ Public Class PersianDate
                 _isLeapYear = M_Persian.leap_persian(iYear)
                 ' A year of zero or below is spelled as its absolute value with a suffix added.
                 If iYear > 0 Then
-                    _ToString = _DayOfweek & " ، " & tmpNumberToString.DigitSpelling(iDay, False) & " " & _MonthName & " ، " & tmpNumberToString.DigitSpelling(iYear, False)
+                    _ToString = _DayOfweek & " ، " & NumberToString.DigitSpelling(iDay, False) & " " & _MonthName & " ، " & NumberToString.DigitSpelling(iYear, False)
                 Else
-                    _ToString = _DayOfweek & " ، " & tmpNumberToString.DigitSpelling(iDay, False) & " " & _MonthName & " ، " & tmpNumberToString.DigitSpelling(Math.Abs(iYear), False) & " قبل از هجرت "
+                    _ToString = _DayOfweek & " ، " & NumberToString.DigitSpelling(iDay, False) & " " & _MonthName & " ، " & NumberToString.DigitSpelling(Math.Abs(iYear), False) & " قبل از هجرت "
                 End If
 
             Catch ex As System.Exception
@@ -286,7 +285,7 @@ Public Class PersianDate
             End Select
             Persian_jdn = M_Persian.persian_jdn(CType(iyear, Short), CType(imonth, Byte), CType(iday, Byte))
             ' This reverses the JDN offset used in setDate, so the result carries no time of day.
-            Return Date.FromOADate(Persian_jdn - 2415019)
+            Return Date.FromOADate(Persian_jdn - M_Persian.JDNno)
         Else
             Err.Raise(13, "PersianToolsPack ", strDate & " is not valid Persian Date." & vbCrLf & "Use Date in yyyy/mm/dd format.")
         End If
@@ -302,8 +301,8 @@ Public Class PersianDate
         End Select
 
         Dim Persian_jdn As Long
-        Persian_jdn = M_Persian.persian_jdn(CType(iYear, Short), CType(iMonth, Byte), CType(iDay, Byte))
-        Return Date.FromOADate(Persian_jdn - 2415019)
+        Persian_jdn = M_Persian.persian_jdn(iYear, iMonth, iDay)
+        Return Date.FromOADate(Persian_jdn - M_Persian.JDNno)
 
     End Function
 
