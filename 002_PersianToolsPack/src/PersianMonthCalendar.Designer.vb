@@ -19,7 +19,7 @@ Partial Class PersianMonthCalendar
     'Do not modify it using the code editor.
     Friend WithEvents lblYearMonth As System.Windows.Forms.Label
     Friend WithEvents YearUpdown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents ctxMenua As System.Windows.Forms.ContextMenu
+    Friend WithEvents ctxMonthMenu As System.Windows.Forms.ContextMenu
     Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
@@ -52,7 +52,7 @@ Partial Class PersianMonthCalendar
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnNext = New System.Windows.Forms.Button
         Me.lblYearMonth = New System.Windows.Forms.Label
-        Me.ctxMenua = New System.Windows.Forms.ContextMenu
+        Me.ctxMonthMenu = New System.Windows.Forms.ContextMenu
         Me.MenuItem1 = New System.Windows.Forms.MenuItem
         Me.MenuItem2 = New System.Windows.Forms.MenuItem
         Me.MenuItem3 = New System.Windows.Forms.MenuItem
@@ -172,9 +172,9 @@ Partial Class PersianMonthCalendar
         Me.lblYearMonth.TabIndex = 3
         Me.lblYearMonth.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'ctxMenua
+        'ctxMonthMenu
         '
-        Me.ctxMenua.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.MenuItem2, Me.MenuItem3, Me.MenuItem4, Me.MenuItem5, Me.MenuItem6, Me.MenuItem7, Me.MenuItem8, Me.MenuItem9, Me.MenuItem10, Me.MenuItem11, Me.MenuItem12})
+        Me.ctxMonthMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.MenuItem2, Me.MenuItem3, Me.MenuItem4, Me.MenuItem5, Me.MenuItem6, Me.MenuItem7, Me.MenuItem8, Me.MenuItem9, Me.MenuItem10, Me.MenuItem11, Me.MenuItem12})
         '
         'MenuItem1
         '

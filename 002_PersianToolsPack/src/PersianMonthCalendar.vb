@@ -7,7 +7,7 @@ Imports System.Resources
     Dim pd As New PersianDate
     Dim l As Label
     Private _Size As SizeF
-    Private _tirleBackColor, _tirleBackforColor As System.Drawing.Color
+    Private _titleBackColor, _titleForeColor As System.Drawing.Color
 
 
     Private _font As New Font("Tahoma", 8, FontStyle.Regular, GraphicsUnit.Point)
@@ -79,18 +79,18 @@ Imports System.Resources
 
     Private Sub lblYearMonth_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblYearMonth.Click
 
-        Dim point1, pointr As Point
-        pointr = New Point()
-        point1 = New Point(MousePosition.X, MousePosition.Y)
-        pointr = lblYearMonth.PointToClient(point1)
+        Dim screenPoint, clientPoint As Point
+        clientPoint = New Point()
+        screenPoint = New Point(MousePosition.X, MousePosition.Y)
+        clientPoint = lblYearMonth.PointToClient(screenPoint)
 
         ' A click on the left half of the title opens the year spinner, and a click on the right
         ' half opens the month menu.
-        If pointr.X < lblYearMonth.Width / 2 Then
+        If clientPoint.X < lblYearMonth.Width / 2 Then
             YearUpdown.Value = iPersianYear
             YearUpdown.Visible = True
         Else
-            ctxMenua.Show(lblYearMonth, pointr)
+            ctxMonthMenu.Show(lblYearMonth, clientPoint)
         End If
 
     End Sub
@@ -194,7 +194,7 @@ Imports System.Resources
     End Sub
 
     Private Sub initCalendar(ByVal iYear As Integer, ByVal iMonth As Integer)
-        Dim bDayName(5, 6, 2) As Byte
+        Dim bDayNumber(5, 6, 2) As Byte
         ' Old day labels are removed and released before the grid is rebuilt. Every rebuild creates
         ' new labels and attaches handlers to them.
         Dim oldLabels(pnl.Controls.Count - 1) As Control
@@ -203,7 +203,7 @@ Imports System.Resources
         For Each old As Control In oldLabels
             old.Dispose()
         Next
-        bDayName = MonthGrid(iYear, iMonth)
+        bDayNumber = MonthGrid(iYear, iMonth)
         lblYearMonth.Text = iPersianYear & "/" & iPersianMonth
         Try
             For i As Integer = 0 To 6
@@ -231,19 +231,19 @@ Imports System.Resources
                 For j As Integer = 0 To 6
                     l = New Label
                     With l
-                        If bDayName(i, 6 - j, 1) <> 0 Then
-                            .Text = bDayName(i, 6 - j, 1)
+                        If bDayNumber(i, 6 - j, 1) <> 0 Then
+                            .Text = bDayNumber(i, 6 - j, 1)
                             ' For month 1 this tag is 0, and for month 12 the next-month tag below
                             ' is 13. The mouse handlers read 0 as the last month of the previous
                             ' year and 13 as the first month of the next year.
                             .Tag = iMonth - 1
                             .ForeColor = Drawing.Color.Violet
-                        ElseIf bDayName(i, 6 - j, 0) <> 0 Then
-                            .Text = bDayName(i, 6 - j, 0)
+                        ElseIf bDayNumber(i, 6 - j, 0) <> 0 Then
+                            .Text = bDayNumber(i, 6 - j, 0)
                             .Tag = iMonth
                             .ForeColor = Drawing.Color.Black
-                        ElseIf bDayName(i, 6 - j, 2) <> 0 Then
-                            .Text = bDayName(i, 6 - j, 2)
+                        ElseIf bDayNumber(i, 6 - j, 2) <> 0 Then
+                            .Text = bDayNumber(i, 6 - j, 2)
                             .Tag = iMonth + 1
                             .ForeColor = Drawing.Color.Violet
                         End If
@@ -255,9 +255,9 @@ Imports System.Resources
                         ' Week rows start below the header row, with 1 px between rows.
                         .Top = _Size.Height + 1 + i * (l.Height + 1)
                         .RightToLeft = RightToLeft.Inherit
-                        If PersianDate.ToMiladi(iYear, iMonth, bDayName(i, 6 - j, 0)) = Now.Date Then
+                        If PersianDate.ToMiladi(iYear, iMonth, bDayNumber(i, 6 - j, 0)) = Now.Date Then
                             l.BackColor = Drawing.Color.Tomato
-                        ElseIf PersianDate.ToMiladi(iYear, iMonth, bDayName(i, 6 - j, 0)) = PersianDate.ToMiladi(_selectedDate.shortDate) Then
+                        ElseIf PersianDate.ToMiladi(iYear, iMonth, bDayNumber(i, 6 - j, 0)) = PersianDate.ToMiladi(_selectedDate.shortDate) Then
                             l.BackColor = Drawing.Color.Yellow
                         Else
                             l.BackColor = Drawing.Color.White
@@ -276,24 +276,24 @@ Imports System.Resources
     End Sub
 
     Private Sub MyEventHandler_mouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        Dim selectedDayName As Integer
+        Dim clickedMonth As Integer
         Dim l As Label = CType(sender, Label)
         ' The clicked cell's tag holds its month, possibly 0 or 13, and sets the year and month
         ' shown after the click.
-        selectedDayName = Val(l.Tag)
-        If selectedDayName = 0 Then
+        clickedMonth = Val(l.Tag)
+        If clickedMonth = 0 Then
             iPersianYear -= 1
             iPersianMonth = 12
-        ElseIf selectedDayName = 13 Then
+        ElseIf clickedMonth = 13 Then
             iPersianYear += 1
             iPersianMonth = 1
         Else
-            iPersianMonth = selectedDayName
+            iPersianMonth = clickedMonth
         End If
         ' The date goes to Gregorian and back so PDate carries the longDate and shortDate forms
         ' used below.
-        Dim d3 As Date = PersianDate.ToMiladi(iPersianYear, iPersianMonth, Val(l.Text))
-        Dim PDate As PersianDate.PersianDateType = PersianDate.ToShamsi(d3)
+        Dim clickedDate As Date = PersianDate.ToMiladi(iPersianYear, iPersianMonth, Val(l.Text))
+        Dim PDate As PersianDate.PersianDateType = PersianDate.ToShamsi(clickedDate)
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Left
                 _selectedDate = PDate
@@ -415,7 +415,7 @@ Imports System.Resources
 
     End Function
 
-    Private Sub Panel1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTitle.MouseMove
+    Private Sub pnlTitle_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTitle.MouseMove
         ' Moving over the title bar hides the year spinner.
         YearUpdown.Visible = False
     End Sub
