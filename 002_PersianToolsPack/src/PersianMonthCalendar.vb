@@ -80,7 +80,6 @@ Imports System.Resources
     Private Sub lblYearMonth_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblYearMonth.Click
 
         Dim screenPoint, clientPoint As Point
-        clientPoint = New Point()
         screenPoint = New Point(MousePosition.X, MousePosition.Y)
         clientPoint = lblYearMonth.PointToClient(screenPoint)
 
@@ -371,11 +370,10 @@ Imports System.Resources
         Dim D, R, C, iStartDay As Integer
 
         Dim daCurrent, daCalc As Date
-        Dim a As DateTime = PersianDate.ToMiladi(iYear, iMonth, 1)
+        daCurrent = PersianDate.ToMiladi(iYear, iMonth, 1)
         ' iStartDay is the zero-based column of the 1st of the month. If DayIndex is 3, the 1st
         ' goes in column 2, and columns 0 and 1 of row 0 hold the last days of the previous month.
-        iStartDay = PersianDate.ToShamsi(a).DayIndex - 1
-        daCurrent = a
+        iStartDay = PersianDate.ToShamsi(daCurrent).DayIndex - 1
         ' Six rows of seven columns cover any start column, because at most 31 + 6 = 37 cells are
         ' needed. Slot 0 holds a current-month day, slot 1 a previous-month day and slot 2 a
         ' next-month day. Exactly one slot per cell is set.
@@ -388,7 +386,7 @@ Imports System.Resources
                 For C = 0 To 6
                     ' D counts the 42 cells row by row from 1, so D - iStartDay is the day number
                     ' of the cell. With iStartDay 2, row 1 column 0 has D 8 and holds day 6.
-                    D = (D) + 1
+                    D = D + 1
                     If C >= iStartDay And R = 0 Then
                         objArray(R, C, 0) = CByte(C - iStartDay + 1)
                     ElseIf C < iStartDay And R = 0 Then
