@@ -4,8 +4,6 @@ Public Class MyDesigner : Inherits ControlDesigner
 
     Public Overrides ReadOnly Property SelectionRules() As SelectionRules
         Get
-            Dim _Control As UserControl = Me.Control
-
             'Get the autocreated selection rules
             Dim rules As SelectionRules = MyBase.SelectionRules
 
