@@ -34,7 +34,7 @@ Friend Module M_Persian
     End Function
 
     Public Sub jdn_persian(ByVal jdn As Long, ByRef iYear As Short, ByRef iMonth As Byte, ByRef iDay As Byte)
-        Dim sX, _sy As Object
+        Dim sX, sY As Object
         Dim diffjdn, Leap4nb As Long
         Dim Num1461, Num4nb As Integer
         diffjdn = jdn - persian_jdn(475, 1, 1)
@@ -47,8 +47,8 @@ Friend Module M_Persian
             Num4nb = 2820
         Else
             sX = Int(Leap4nb / 366)
-            _sy = MMod(Leap4nb, 366)
-            Num4nb = Int(((2134 * sX) + (2816 * _sy) + 2815) / 1028522) + sX + 1
+            sY = MMod(Leap4nb, 366)
+            Num4nb = Int(((2134 * sX) + (2816 * sY) + 2815) / 1028522) + sX + 1
         End If
         iYear = Num4nb + 2820 * Num1461 + 474
         ' Skips year zero, so the year before 1 is -1.

@@ -11,7 +11,7 @@ Public Class NumberToString
                                          "هشتاد", "نود", ""}
     Private Shared Sadgan() As String = {"", "يكصد", "دويست", "سيصد", "چهارصد", "پانصد", "ششصد", _
                                          "هفتصد", "هشتصد", "نُه‌صد"}
-    Private Shared h() As String = {"", " هزار", " ميليون", " ميليارد", " تريليون", " تريليارد"}
+    Private Shared ScaleWords() As String = {"", " هزار", " ميليون", " ميليارد", " تريليون", " تريليارد"}
 
     Private Shared Function DtoS(ByVal lDigit As Long) As String
         If lDigit = 0 Then Return Yekan(0)
@@ -28,7 +28,7 @@ Public Class NumberToString
                 sSelectedDigit = "0" & sSelectedDigit
             Loop
             For iSegment = 3 To sSelectedDigit.Length Step 3
-                ' Index 0 holds the units group, and the index also selects the scale word from h.
+                ' Index 0 holds the units group, and the index also selects its word in ScaleWords.
                 sSegment((iSegment / 3) - 1) = sSelectedDigit.Substring(sSelectedDigit.Length - iSegment, 3)
             Next
             ' Six groups cover up to 18 digits. A longer number indexes past sSegment, and the
@@ -67,7 +67,7 @@ Public Class NumberToString
                     sSegmentResult = sSegmentResult & Yekan(iSeg0)
                 End If
 
-                sResult &= sSegmentResult & h(iSegment)
+                sResult &= sSegmentResult & ScaleWords(iSegment)
 ContinueReturn:
             Next
             Return sResult

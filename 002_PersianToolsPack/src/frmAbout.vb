@@ -10,8 +10,8 @@ Partial Public Class frmAbout
 
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Title and version are read at load time, and Label2 keeps its designer text.
-        Dim o As New AssemblyInfo
-        lbl1.Text = o.Title
-        Label1.Text = o.Version
+        Dim info As New AssemblyInfo
+        lbl1.Text = info.Title
+        Label1.Text = info.Version
     End Sub
 End Class
